@@ -154,10 +154,11 @@ Public Class Form1
 
                 Dim dst As String
 
-                status.Text = "展開中... " & IO.Path.GetFileName(src)
+                Me.Invoke(New MethodInvoker(Sub() status.Text = "展開中... " & IO.Path.GetFileName(src)))
                 ' "-oorg" extracts into "org" relative to the current directory, which is orgdir
-                ' while _tmpdir is ".". "e" drops the folder structure inside the archive.
-                exec(archive, "-oorg e """ & src & """")
+                ' while _tmpdir is ".". "e" drops the folder structure inside the archive, and "-y"
+                ' lets a later file of the same name overwrite the earlier one without asking.
+                exec(archive, "-oorg -y e """ & src & """")
 
                 Dim cnt As Integer = 0
                 Dim files As String() = getfiles(orgdir, "\.(jpg|png|bmp|gif)$", True).ToArray()
@@ -167,7 +168,7 @@ Public Class Form1
                     ' by getItem, so it is not retried.
                     If canceled Then GoTo cleanup
                     setPg(cnt, files.Length)
-                    status.Text = "変換中... " & IO.Path.GetFileName(file) & " of " & files.Length & " - " & IO.Path.GetFileName(src)
+                    Me.Invoke(New MethodInvoker(Sub() status.Text = "変換中... " & IO.Path.GetFileName(file) & " of " & files.Length & " - " & IO.Path.GetFileName(src)))
                     ' The path is made relative to the current directory, so the delete below
                     ' rebuilds the full path from the current directory.
                     file = fullpath2path(Environment.CurrentDirectory, file)
@@ -204,7 +205,7 @@ Public Class Form1
 
                 ' Example: "D:\books\vol1.rar" gives "D:\books/vol1_new.zip".
                 dst = IO.Path.GetDirectoryName(src) & "/" & IO.Path.GetFileNameWithoutExtension(src) & "_new.zip"
-                status.Text = "圧縮中... " & IO.Path.GetFileName(dst)
+                Me.Invoke(New MethodInvoker(Sub() status.Text = "圧縮中... " & IO.Path.GetFileName(dst)))
                 ' 7-Zip "a" adds to an existing archive, so an old result is removed first.
                 If IO.File.Exists(dst) Then
                     IO.File.Delete(dst)
@@ -215,7 +216,8 @@ Public Class Form1
                     ' Each path is quoted so names with spaces stay one argument.
                     files(i) = """" & files(i) & """"
                 Next
-                exec(archive, "a """ & dst & """ " & Join(files, " "))
+                ' With no file names 7-Zip "a" would pack the whole current directory.
+                If files.Length > 0 Then exec(archive, "a """ & dst & """ " & Join(files, " "))
             End If
 
 cleanup:

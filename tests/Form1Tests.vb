@@ -59,7 +59,15 @@ Public Class Form1Tests
     <Fact>
     Public Sub ConvertPacksFittedJpegsBesideTheSource()
         Dim zip As String = MakeZip("my book", New Size(300, 200), New Size(100, 400), New Size(50, 50))
+        Using archive As ZipArchive = ZipFile.Open(zip, ZipArchiveMode.Update)
+            ' A name found again in a folder, flattened onto the first, then a new one after it.
+            archive.CreateEntryFromFile(Path.Combine(work, "my book.in", "p0.png"), "vol2/p0.png")
+            archive.CreateEntryFromFile(Path.Combine(work, "my book.in", "p1.jpg"), "vol2/p3.jpg")
+        End Using
         form.lv.Items.Add(zip)
+        form.lv.Items.Add(MakeZip("notes"))
+        Dim offThread As Boolean = False
+        AddHandler form.status.TextChanged, Sub() offThread = offThread OrElse form.InvokeRequired
         setting._size = New Size(64, 64)
         setting._q = 50
         setting._rotate = Form1.hoge.Crotate.時計回りに
@@ -68,8 +76,11 @@ Public Class Form1Tests
 
         Assert.False(form.bStop.Enabled)
         Assert.True(form.bAdd.Enabled)
+        Assert.False(offThread)
+        ' An archive without images gives no zip.
+        Assert.False(File.Exists(Path.Combine(work, "notes_new.zip")))
         Using result As ZipArchive = ZipFile.OpenRead(Path.Combine(work, "my book_new.zip"))
-            Assert.Equal({"p0_new.jpg", "p1_new.jpg", "p2_new.jpg"}, result.Entries.Select(Function(entry) entry.Name).OrderBy(Function(name) name))
+            Assert.Equal({"p0_new.jpg", "p1_new.jpg", "p2_new.jpg", "p3_new.jpg"}, result.Entries.Select(Function(entry) entry.Name).OrderBy(Function(name) name))
             For Each entry As ZipArchiveEntry In result.Entries
                 Using image As Image = Image.FromStream(New MemoryStream(New BinaryReader(entry.Open()).ReadBytes(CInt(entry.Length))))
                     Assert.Equal(Imaging.ImageFormat.Jpeg, image.RawFormat)
