@@ -92,6 +92,7 @@ Public Class Form1
         status.Text = ""
         If lv.Items.Count = 0 Then _canceled = True
         pg.Value = 0
+        If Not Visible Then Close()
     End Sub
 
     Public Delegate Function setPgDelegate(ByVal n As Integer, ByVal m As Integer) As Object
@@ -253,6 +254,16 @@ finish:
 
     Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bConf.Click
         If tab.SelectedIndex = 0 Then tab.SelectedIndex = 1
+    End Sub
+
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' While a conversion runs, closing hides the window and stops the run. done() closes it
+        ' once the worker is through with the form.
+        If Not bExit.Enabled Then
+            e.Cancel = True
+            Hide()
+            canceled = True
+        End If
     End Sub
 
     Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bExit.Click

@@ -109,6 +109,14 @@ Public Class Form1Tests
         Assert.Equal(Path.Combine(work, "second.zip"), form.lv.Items(0).Text)
         Assert.True(form.bConv.Enabled)
         Assert.False(File.Exists(Path.Combine(work, "second_new.zip")))
+
+        ' Closing the window during a run hides it at once and closes it when the run has stopped.
+        form.bConv.PerformClick()
+        Assert.True(Pump(Function() form.bStop.Enabled, 60))
+        form.Close()
+        Assert.False(form.Visible)
+        Assert.True(Pump(Function() form.IsDisposed, 60))
+        Assert.False(Directory.Exists(Path.Combine(work, "org")))
     End Sub
 
     <Fact>
