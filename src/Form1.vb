@@ -248,8 +248,9 @@ finish:
         psi.UseShellExecute = False
         psi.CreateNoWindow = True
         psi.Arguments = Replace(args, "\", "/")
-        Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
-        p.WaitForExit()
+        Using p As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
+            p.WaitForExit()
+        End Using
     End Sub
 
     Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bConf.Click
@@ -352,8 +353,8 @@ finish:
     End Function
 
     ''' <summary>
-    ''' Example: base "C:\app" and target "C:\app\org\a b.jpg" give "org\a b.jpg". UrlDecode turns
-    ''' the "%20" from the Uri back into a space.
+    ''' Example: base "C:\app" and target "C:\app\org\a b.jpg" give "org\a b.jpg". UnescapeDataString
+    ''' turns the "%20" from the Uri back into a space and leaves a "+" as it is.
     ''' </summary>
     Private Function fullpath2path(ByVal base As String, ByVal target As String) As String
         If IO.Directory.Exists(base) Then
@@ -363,7 +364,7 @@ finish:
         Dim baseUri As New Uri(base)
         Dim targetUri As New Uri(baseUri, target)
         ret = baseUri.MakeRelativeUri(targetUri).ToString()
-        ret = System.Web.HttpUtility.UrlDecode(ret).Replace("/"c, "\"c)
+        ret = Uri.UnescapeDataString(ret).Replace("/"c, "\"c)
         Return ret
     End Function
 
