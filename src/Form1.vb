@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 
 Public Class Form1
 
-    Private setting As New hoge()
+    Private setting As New Settings()
     Private _canceled As Boolean = False
     Private ReadOnly canceledSyncObject As New Object()
 
@@ -184,17 +184,17 @@ Public Class Form1
                         param += " -type GrayScale"
                     End If
                     Select Case setting._rotate
-                        Case hoge.Crotate.時計回りに
+                        Case Settings.Crotate.時計回りに
                             param += " -rotate 90"
-                        Case hoge.Crotate.反時計回りに
+                        Case Settings.Crotate.反時計回りに
                             param += " -rotate -90"
-                        Case hoge.Crotate.さかさまに
+                        Case Settings.Crotate.さかさまに
                             param += " -rotate 180"
                     End Select
                     Select Case setting._refrect
-                        Case hoge.Crefrect.左右反転
+                        Case Settings.Crefrect.左右反転
                             param += " -flop"
-                        Case hoge.Crefrect.上下反転
+                        Case Settings.Crefrect.上下反転
                             param += " -flip"
                     End Select
                     exec(convert, param & " """ & file & """ """ & newfile & "_new.jpg""")
@@ -394,7 +394,7 @@ finish:
     ''' Settings object shown in the PropertyGrid. The attributes give each property its category,
     ''' label and help text.
     ''' </summary>
-    Public Class hoge
+    Public Class Settings
         Private size As New System.Drawing.Size()
         Private samedir As Boolean
         Private outdir As String

@@ -10,7 +10,7 @@ Public Class Form1Tests
 
     Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), "hangou-" & Path.GetRandomFileName())
     Private ReadOnly form As New Form1()
-    Private ReadOnly setting As Form1.hoge
+    Private ReadOnly setting As Form1.Settings
 
     Public Sub New()
         Directory.CreateDirectory(work)
@@ -70,7 +70,7 @@ Public Class Form1Tests
         AddHandler form.status.TextChanged, Sub() offThread = offThread OrElse form.InvokeRequired
         setting._size = New Size(64, 64)
         setting._q = 50
-        setting._rotate = Form1.hoge.Crotate.時計回りに
+        setting._rotate = Form1.Settings.Crotate.時計回りに
         form.bConv.PerformClick()
         Assert.True(Pump(Function() form.lv.Items.Count = 0 AndAlso form.bExit.Enabled, 60))
 
