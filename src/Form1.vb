@@ -24,11 +24,11 @@ Public Class Form1
         Next
     End Sub
 
-    Private Sub ListBox1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragEnter, lv.DragEnter, tab.DragEnter, TabPage1.DragEnter
+    Private Sub lv_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragEnter, lv.DragEnter, tab.DragEnter, TabPage1.DragEnter
         e.Effect = IIf(e.Data.GetDataPresent(DataFormats.FileDrop), DragDropEffects.Copy, DragDropEffects.None)
     End Sub
 
-    Private Sub ListBox1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop, lv.DragDrop, tab.DragDrop, TabPage1.DragDrop
+    Private Sub lv_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop, lv.DragDrop, tab.DragDrop, TabPage1.DragDrop
         Dim files As String() = CType(e.Data.GetData(DataFormats.FileDrop, False), String())
         Dim file As String
         For Each file In files
@@ -253,7 +253,7 @@ finish:
         End Using
     End Sub
 
-    Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bConf.Click
+    Private Sub bConf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bConf.Click
         If tab.SelectedIndex = 0 Then tab.SelectedIndex = 1
     End Sub
 
@@ -267,7 +267,7 @@ finish:
         End If
     End Sub
 
-    Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bExit.Click
+    Private Sub bExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bExit.Click
         Me.Close()
     End Sub
 
@@ -275,7 +275,7 @@ finish:
         MsgBox("hage")
     End Sub
 
-    Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bHelp.Click
+    Private Sub bHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bHelp.Click
         System.Diagnostics.Process.Start("http://tools.example/index.cgi?Dist/Hangousuihan")
     End Sub
 
@@ -299,7 +299,7 @@ finish:
     ''' Bound to Invalidated, so it runs whenever the list repaints. While a conversion runs (Stop
     ''' enabled), Convert stays off.
     ''' </summary>
-    Private Sub lv_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lv.Invalidated
+    Private Sub lv_Invalidated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lv.Invalidated
         If bStop.Enabled Then
             bConv.Enabled = False
         Else
@@ -308,7 +308,7 @@ finish:
         End If
     End Sub
 
-    Private Sub lv_SelectedIndexChanged1(ByVal sender As Object, ByVal e As System.EventArgs) Handles lv.SelectedIndexChanged
+    Private Sub lv_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lv.SelectedIndexChanged
         bDel.Enabled = lv.SelectedItems.Count > 0
     End Sub
 
