@@ -150,8 +150,8 @@ Public Class Form1
                 End If
                 IO.Directory.CreateDirectory(orgdir)
 
-                Dim archive As String = setting._archive_path
-                Dim convert As String = setting._convert_path
+                Dim archiver As String = setting._archive_path
+                Dim converter As String = setting._convert_path
 
                 Dim dst As String
 
@@ -159,7 +159,7 @@ Public Class Form1
                 ' "-oorg" extracts into "org" relative to the current directory, which is orgdir
                 ' while _tmpdir is ".". "e" drops the folder structure inside the archive, and "-y"
                 ' lets a later file of the same name overwrite the earlier one without asking.
-                exec(archive, "-oorg -y e """ & src & """")
+                exec(archiver, "-oorg -y e """ & src & """")
 
                 Dim cnt As Integer = 0
                 Dim files As String() = getfiles(orgdir, "\.(jpg|png|bmp|gif)$", True).ToArray()
@@ -197,7 +197,7 @@ Public Class Form1
                         Case Settings.Crefrect.上下反転
                             param += " -flip"
                     End Select
-                    exec(convert, param & " """ & file & """ """ & newfile & "_new.jpg""")
+                    exec(converter, param & " """ & file & """ """ & newfile & "_new.jpg""")
                     ' The original is deleted so the second scan of orgdir finds only the
                     ' converted _new.jpg files.
                     IO.File.Delete(Environment.CurrentDirectory & "\" & file)
@@ -218,7 +218,7 @@ Public Class Form1
                     files(i) = """" & files(i) & """"
                 Next
                 ' With no file names 7-Zip "a" would pack the whole current directory.
-                If files.Length > 0 Then exec(archive, "a """ & dst & """ " & Join(files, " "))
+                If files.Length > 0 Then exec(archiver, "a """ & dst & """ " & Join(files, " "))
             End If
 
 cleanup:
